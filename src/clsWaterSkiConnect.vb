@@ -61,9 +61,9 @@ Public Class clsWaterSkiConnect
     ''' </summary>
     Public Sub Connect()
         If Not useWSCSSL Then
-            _socket = IO.Socket("http://waterskiconnect.com:40000")
+            _socket = IO.Socket(My.Settings.WSC_URL)
         Else
-            _socket = IO.Socket("https://waterskiconnect.com:44000")
+            _socket = IO.Socket(My.Settings.WSC_SSL_URL)
         End If
 
         _connectstatus = "Connecting"

@@ -216,7 +216,7 @@ Public Class frmIxteTec
             ' Only Tricks start lists are saved; other events are ignored.
             If sl.eventName = "Tricks" Then
                 If wsc.listType = "single" Then
-                    Me.lblNewStartList.Text = "New Start List Received: " & sl.startlistName()
+                    Me.lblNewStartList.Text = "New Start List Received: " & sl.startlistName
                     Me.lblNewStartList.Refresh()
                     ' Refresh paints the banner before the sleep, which blocks the UI thread for
                     ' 250 ms.
@@ -232,20 +232,20 @@ Public Class frmIxteTec
                 ' The file name is EVENTID + SUBID + "-" + list name + "-Round" + round, e.g. ID
                 ' "ABC", sub ID "1", list "Open", round 2 gives "ABC1-Open-Round2.txt" in
                 ' Documents\IxteTec.
-                Dim startListFile As String = System.IO.Path.GetFullPath(myDirectory & "\IxteTec\" & Me.txtEVENTID.Text() & Me.txtEVENTSUBID.Text() & "-" & Trim(sl.startlistName()) & "-Round" & sl.round & ".txt")
+                Dim startListFile As String = System.IO.Path.GetFullPath(myDirectory & "\IxteTec\" & Me.txtEVENTID.Text() & Me.txtEVENTSUBID.Text() & "-" & Trim(sl.startlistName) & "-Round" & sl.round & ".txt")
                 ' GetFullPath resolves any ".." or rooted part in the start list name; if the
                 ' result no longer lies inside the IxteTec folder, the list is logged and no file
                 ' is written.
                 If Not startListFile.StartsWith(startListFolder, StringComparison.OrdinalIgnoreCase) Then
-                    Log("[STARTLIST] Start list name cannot be used as a file name: " & sl.startlistName() & " / " & sl.round, 5)
+                    Log("[STARTLIST] Start list name cannot be used as a file name: " & sl.startlistName & " / " & sl.round, 5)
                     Exit Sub
                 End If
 
                 ' Overwrites any earlier file for the same list and round, one athlete name per
                 ' line.
                 Dim tmp As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(startListFile, False)
-                For Each sla As clsEWSCData.start_list.start_list_line In sl.startlist_athletes()
-                    Log("[STARTLIST][" & sl.startlistName() & "] " & sla.athleteName() & ", " & sla.athleteId() & ", " & sla.score_seed(), 3)
+                For Each sla As clsEWSCData.start_list.start_list_line In sl.startlist_athletes
+                    Log("[STARTLIST][" & sl.startlistName & "] " & sla.athleteName & ", " & sla.athleteId & ", " & sla.score_seed, 3)
                     tmp.WriteLine(sla.athleteName)
                 Next
                 tmp.Close()

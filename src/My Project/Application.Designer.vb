@@ -1,0 +1,21 @@
+Namespace My
+    ''' <summary>
+    ''' Starts the program with the default instance of frmIxteTec as its main form; clsBlackMagic
+    ''' drives the window through that same instance.
+    ''' </summary>
+    Partial Friend Class MyApplication
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.SaveMySettingsOnExit = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()>
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.WelveVio.frmIxteTec
+        End Sub
+    End Class
+End Namespace
