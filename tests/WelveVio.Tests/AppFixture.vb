@@ -16,6 +16,9 @@ Public Class AppFixture
     Private ReadOnly ui As Thread
 
     Public Sub New()
+        ' The Socket.IO clients poll over HTTP; the app, the peer and a second window need more than
+        ' the two connections to one host that .NET allows by default.
+        Net.ServicePointManager.DefaultConnectionLimit = 50
         Service = New StubProcess("scoring-service.js")
         Recorder = New StubProcess("recorder.js")
         Dim s = Global.WelveVio.My.MySettings.Default
