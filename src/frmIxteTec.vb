@@ -519,8 +519,8 @@ Public Class frmIxteTec
         End If
 
 
-        ' After a load, the first skier and Pass 1 are selected.
-        If cmbTrickStartLists.SelectedItem() <> "" Then
+        ' After a load, from a file or from the chosen list, the first skier and Pass 1 are selected.
+        If cmbTrickStartLists.SelectedItem() <> "" Or lblStatus.Text = "Not Connected" Then
             lblNewStartList.Text = ""
             If cmbStartList.Items.Count > 0 Then Me.cmbStartList.SelectedIndex = 0
             cmbTrickPass.SelectedIndex = 0

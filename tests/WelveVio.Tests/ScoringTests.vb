@@ -119,6 +119,17 @@ Public Class ScoringTests
                             End Sub)
             Assert.Equal({"Cat", "Dan"}, AppFixture.OnUi(Function() f.cmbStartList.Items.Cast(Of String).ToArray()))
             Assert.Equal({"Cat", "Pass 1"}, AppFixture.OnUi(Function() {f.cmbStartList.Text, f.cmbTrickPass.Text}))
+
+            AppFixture.OnUi(Sub() f.cmbTrickStartLists.SelectedIndex = -1)
+            f.BeginInvoke(New Action(Sub() f.btnTrickLoadStartList.PerformClick()))
+            Dim message As Form = Nothing
+            Dim deadline = Date.Now.AddSeconds(10)
+            While message Is Nothing AndAlso Date.Now < deadline
+                Threading.Thread.Sleep(200)
+                message = AppFixture.OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = "Load Start List"))
+            End While
+            Assert.NotNull(message)
+            AppFixture.OnUi(Sub() message.Close())
         Finally
             AppFixture.OnUi(Sub() f.rdoFunctionS.Checked = True)
         End Try
