@@ -10,7 +10,8 @@ Public Class StubProcess
     Private ReadOnly script As String
     Private ReadOnly env As Dictionary(Of String, String)
     Private proc As Process
-    Public ReadOnly Output As New ConcurrentQueue(Of String)
+    ''' <summary>What the running stand-in printed; a start begins it anew.</summary>
+    Public Output As New ConcurrentQueue(Of String)
 
     Public Sub New(script As String, Optional env As Dictionary(Of String, String) = Nothing)
         Me.script = script
@@ -29,10 +30,12 @@ Public Class StubProcess
             info.EnvironmentVariables(kv.Key) = kv.Value
         Next
         Dim started As New Threading.ManualResetEventSlim()
+        Dim printed As New ConcurrentQueue(Of String)
+        Output = printed
         proc = Process.Start(info)
         AddHandler proc.OutputDataReceived, Sub(s, e)
                                                 If e.Data Is Nothing Then Return
-                                                Output.Enqueue(e.Data)
+                                                printed.Enqueue(e.Data)
                                                 started.Set()
                                             End Sub
         proc.BeginOutputReadLine()
