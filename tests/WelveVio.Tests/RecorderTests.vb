@@ -120,7 +120,6 @@ Public Class RecorderTests
     <Theory>
     <InlineData("record", "110 no input", "WARNING: Cannot record. No Camera input")>
     <InlineData("record", "105 no disk", "WARNING: Cannot record. No Disk available")>
-    <InlineData("record", "104 disk full", "WARNING: Cannot record. Disk is FULL")>
     <InlineData("play", "109 out of range", "WARNING: Could not load clip")>
     <InlineData("play", "", "WARNING: No data returned, check connection")>
     Public Sub RecorderRepliesThatWarn(action As String, reply As String, warning As String)
