@@ -450,16 +450,16 @@ Public Class clsBlackMagic
                 End If
             Next
 
-            ' Only the first and third characters are read: "8.4.1" gives major 8 and minor 4.
-            bmdStatusMain = Left(bmdStatus, 1)
-            bmdStatusSub = Left(Mid(bmdStatus, 3), 1)
+            ' Major and minor are the first two dot-separated parts: "8.4.1" gives major 8 and minor 4.
+            bmdStatusMain = Split(bmdStatus, ".")(0)
+            bmdStatusSub = Split(bmdStatus & ".", ".")(1)
 
             bmdCorrectVersion = False
             ' Any major above 8 passes. Major 8 needs minor 4 or more. The patch digit is not
-            ' checked.
-            If CInt(bmdStatusMain) > 8 Then
+            ' checked, and a reply without a version line reads as version 0.
+            If Val(bmdStatusMain) > 8 Then
                 bmdCorrectVersion = True
-            ElseIf CInt(bmdStatusMain) = 8 And CInt(bmdStatusSub) >= 4 Then
+            ElseIf Val(bmdStatusMain) = 8 And Val(bmdStatusSub) >= 4 Then
                 bmdCorrectVersion = True
             End If
 

@@ -89,11 +89,7 @@ Public Class clsEWSCData
             Public officialCountry As String
         End Class
         Public NetworkStream As NetworkStream
-        ''' <summary>
-        ''' Every ScoringScore creates its own TcpClient at construction, including each one made by
-        ''' Clone.
-        ''' </summary>
-        Public TcpClient As New TcpClient
+        Public TcpClient As TcpClient
         ''' <summary>
         ''' Derives score_buoy from the text in score. With "@", the character just before it is
         ''' dropped as well, so "3 @ 10.75" gives 3. With "/", everything before it is kept, so

@@ -403,13 +403,14 @@ Public Class frmIxteTec
     Private Sub btnBMDPlay100_Click(sender As Object, e As EventArgs) Handles btnBMDPlay100.Click
         Dim r As String
         Dim sp As String
+        If lstClipList.SelectedItems.Count = 0 Then Exit Sub
         ' The button colours are swapped while the command runs. Refresh paints them at once
         ' because the UI thread is busy until the end.
         btnBMDPlay100.ForeColor = Color.DarkGreen
         btnBMDPlay100.BackColor = Color.White
         btnBMDPlay100.Refresh()
 
-        ' A clip must be selected and its text must contain ":"; the clip ID is the text before
+        ' The selected clip's text must contain ":"; the clip ID is the text before
         ' the first colon, e.g. "12: Pass" gives "12".
         r = lstClipList.SelectedItems(0).ToString
         sp = r.Substring(0, InStr(r, ":") - 1)
@@ -476,7 +477,7 @@ Public Class frmIxteTec
         Dim strFileName As String
 
         'FILE VERSION
-        If lblStatus.Text = "Not Connected" Then
+        If lblStatus.Text <> "Connected" Then
             Dim objDialog As OpenFileDialog = New OpenFileDialog()
             objDialog.DefaultExt = "txt"
             objDialog.FileName = "defaultname"
@@ -521,7 +522,7 @@ Public Class frmIxteTec
 
 
         ' After a load, from a file or from the chosen list, the first skier and Pass 1 are selected.
-        If cmbTrickStartLists.SelectedItem() <> "" Or lblStatus.Text = "Not Connected" Then
+        If cmbTrickStartLists.SelectedItem() <> "" Or lblStatus.Text <> "Connected" Then
             lblNewStartList.Text = ""
             If cmbStartList.Items.Count > 0 Then Me.cmbStartList.SelectedIndex = 0
             cmbTrickPass.SelectedIndex = 0
@@ -758,6 +759,7 @@ Public Class frmIxteTec
     Private Sub btnBMDPlay80_Click(sender As Object, e As EventArgs) Handles btnBMDPlay80.Click
         Dim r As String
         Dim sp As String
+        If lstClipList.SelectedItems.Count = 0 Then Exit Sub
         btnBMDPlay80.ForeColor = Color.DarkGreen
         btnBMDPlay80.BackColor = Color.White
         btnBMDPlay80.Refresh()

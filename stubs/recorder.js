@@ -2,13 +2,13 @@
 // protocol on TCP port 9993. Every line ends in CRLF; a reply starts "<code> <text>" and a
 // multi-line reply ends with an empty line. It keeps the clips recorded so far, the free space,
 // the transport state and timecode, and answers as clsBlackMagic and frmIxteTec read it.
-// Settings (environment): RECORDER_VERSION (software version, 8.4.1), RECORDER_TOTAL and
-// RECORDER_FREE (disk sizes in bytes), RECORDER_CLIP (bytes a recorded clip takes),
-// RECORDER_HOST (127.0.0.1). Start: node stubs/recorder.js
+// Settings (environment): RECORDER_VERSION (software version, 8.4.1; empty leaves its line
+// out), RECORDER_TOTAL and RECORDER_FREE (disk sizes in bytes), RECORDER_CLIP (bytes a
+// recorded clip takes), RECORDER_HOST (127.0.0.1). Start: node stubs/recorder.js
 const net = require('net');
 
 const GiB = 1024 * 1024 * 1024;
-const version = process.env.RECORDER_VERSION || '8.4.1';
+const version = process.env.RECORDER_VERSION ?? '8.4.1';
 const total = Number(process.env.RECORDER_TOTAL || 500 * GiB);
 let free = Number(process.env.RECORDER_FREE || 400 * GiB);
 const clipBytes = Number(process.env.RECORDER_CLIP || GiB);
@@ -38,7 +38,8 @@ function block(head, lines) {
 function answer(line) {
   let m;
   if (line === 'device info') {
-    return block('204 device info:', ['protocol version: 1.11', 'model: Recorder stand-in', `software version: ${version}`]);
+    return block('204 device info:', ['protocol version: 1.11', 'model: Recorder stand-in',
+      ...(version ? [`software version: ${version}`] : [])]);
   }
   if (line === 'disk list') {
     return block('206 disk list:', ['slot id: 1', ...clips.map((name, i) => `${i + 1}: ${name}.mp4 H.264 1080p30 00:00:40:00`)]);

@@ -59,12 +59,14 @@ Public Class RecorderTests
     End Sub
 
     <Fact>
-    Public Sub StorageUnderTenPercentIsRedAndOldSoftwareIsWarned()
+    Public Sub StorageUnderTenPercentIsRedAndOldOrMissingSoftwareVersionsAreWarned()
         Try
             ConnectTo(New Dictionary(Of String, String) From {{"RECORDER_VERSION", "8.3.2"}, {"RECORDER_TOTAL", "100000000000"}, {"RECORDER_FREE", "5000000000"}})
             Assert.Equal(" 5%", AppFixture.OnUi(Function() f.lblStorageLeft.Text))
             Assert.Equal(Color.Red, AppFixture.OnUi(Function() f.lblStorageLeft.BackColor))
             Assert.Equal("needs to be at version 8.4.1 or higher (8.3.2)", AppFixture.OnUi(Function() f.lblBMDStatus.Text))
+            ConnectTo(New Dictionary(Of String, String) From {{"RECORDER_VERSION", ""}})
+            Assert.Equal("needs to be at version 8.4.1 or higher (    )", AppFixture.OnUi(Function() f.lblBMDStatus.Text))
         Finally
             ConnectTo(New Dictionary(Of String, String))
         End Try
@@ -176,6 +178,8 @@ Public Class RecorderTests
     <Fact>
     Public Sub PlayPauseAndJumpsDriveTheSelectedClip()
         ConnectTo()
+        Click(Function() f.btnBMDPlay100)
+        Click(Function() f.btnBMDPlay80)
         RecordOneClip("Player")
         Click(Function() f.btnBMDPlay100)
         Click(Function() f.btnBMDFwd5)

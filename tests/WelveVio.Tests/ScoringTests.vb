@@ -121,19 +121,42 @@ Public Class ScoringTests
             Assert.Equal({"Cat", "Pass 1"}, AppFixture.OnUi(Function() {f.cmbStartList.Text, f.cmbTrickPass.Text}))
 
             AppFixture.OnUi(Sub() f.cmbTrickStartLists.SelectedIndex = -1)
-            f.BeginInvoke(New Action(Sub() f.btnTrickLoadStartList.PerformClick()))
-            Dim message As Form = Nothing
-            Dim deadline = Date.Now.AddSeconds(10)
-            While message Is Nothing AndAlso Date.Now < deadline
-                Threading.Thread.Sleep(200)
-                message = AppFixture.OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = "Load Start List"))
-            End While
-            Assert.NotNull(message)
+            Dim message = ClickToOpen(Function() f.btnTrickLoadStartList, "Load Start List")
             AppFixture.OnUi(Sub() message.Close())
+
+            ' Once the service is gone the button loads a file chosen in a file dialog.
+            Dim chosen = Path.Combine(Folder, "chosen.txt")
+            IO.File.WriteAllLines(chosen, {"Fay", "Gus"})
+            AppFixture.Service.Dispose()
+            Assert.True(AppFixture.WaitFor(Function() f.lblStatus.Text = "Disconnected", 20))
+            Dim dialog = ClickToOpen(Function() f.btnTrickLoadStartList, "Select file")
+            AppFixture.OnUi(Sub() Inside(Of ComboBox)(dialog).First(Function(c) c.Text = "defaultname").Text = chosen)
+            dialog.BeginInvoke(New Action(Sub() Inside(Of Button)(dialog).First(Function(c) c.Text.Replace("&", "") = "Open").PerformClick()))
+            Assert.True(AppFixture.WaitFor(Function() f.cmbStartList.Text = "Fay" AndAlso f.cmbTrickPass.Text = "Pass 1"))
+            Assert.Equal({"Fay", "Gus"}, AppFixture.OnUi(Function() f.cmbStartList.Items.Cast(Of String).ToArray()))
         Finally
             AppFixture.OnUi(Sub() f.rdoFunctionS.Checked = True)
+            AppFixture.Service.Restart()
+            Assert.True(AppFixture.WaitFor(Function() f.lblStatus.Text = "Connected", 30))
         End Try
     End Sub
+
+    ''' <summary>Clicks a button that opens a modal window and returns that window once it shows.</summary>
+    Private Function ClickToOpen(button As Func(Of Button), title As String) As Form
+        f.BeginInvoke(New Action(Sub() button().PerformClick()))
+        Dim window As Form = Nothing
+        Dim deadline = Date.Now.AddSeconds(10)
+        While window Is Nothing AndAlso Date.Now < deadline
+            Threading.Thread.Sleep(200)
+            window = AppFixture.OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = title))
+        End While
+        Assert.NotNull(window)
+        Return window
+    End Function
+
+    Private Shared Function Inside(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) Inside(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, {})))
+    End Function
 
     <Fact>
     Public Sub BoatDataReachesTheScoringService()
