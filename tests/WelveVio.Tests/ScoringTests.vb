@@ -145,12 +145,10 @@ Public Class ScoringTests
     Private Function ClickToOpen(button As Func(Of Button), title As String) As Form
         f.BeginInvoke(New Action(Sub() button().PerformClick()))
         Dim window As Form = Nothing
-        Dim deadline = Date.Now.AddSeconds(10)
-        While window Is Nothing AndAlso Date.Now < deadline
-            Threading.Thread.Sleep(200)
-            window = AppFixture.OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = title))
-        End While
-        Assert.NotNull(window)
+        Assert.True(AppFixture.WaitFor(Function()
+                                           window = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(w) w.Text = title)
+                                           Return window IsNot Nothing
+                                       End Function), title & " did not open")
         Return window
     End Function
 
@@ -164,10 +162,7 @@ Public Class ScoringTests
         wsc.socket_send_boatpath_data(New clsEWSCData.boat_path_slalom With {.athleteName = "Path"})
         wsc.socket_send_boatpath_data_detail(New clsEWSCData.boat_path_slalom_detail With {.athleteName = "Detail"})
         wsc.socket_send_boat_times(New clsEWSCData.boat_time_slalom With {.athleteName = "Times", .b1 = 1.5})
-        Dim deadline = Date.Now.AddSeconds(10)
-        While peer.Received.Count < 3 AndAlso Date.Now < deadline
-            Threading.Thread.Sleep(100)
-        End While
+        Assert.True(AppFixture.WaitFor(Function() peer.Received.Count >= 3))
         Dim got = peer.Received.ToArray()
         Assert.Contains(got, Function(m) m.StartsWith("boatpath_data {") AndAlso m.Contains("""athleteName"":""Path"""))
         Assert.Contains(got, Function(m) m.StartsWith("boatpath_data_detail {") AndAlso m.Contains("""athleteName"":""Detail"""))
