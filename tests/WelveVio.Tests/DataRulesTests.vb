@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 17: the data rules of clsEWSCData and clsWaterSkiConnect that the jobs rest on.
+''' The data rules of clsEWSCData and clsWaterSkiConnect that the program rests on.
 ''' </summary>
 Public Class DataRulesTests
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Jobs 8 to 14: the recorder through clsBlackMagic and the buttons of the main form (the default
+''' The recorder through clsBlackMagic and the buttons of the main form (the default
 ''' instance that clsBlackMagic drives), against the recorder stand-in.
 ''' </summary>
 <Collection("App")>

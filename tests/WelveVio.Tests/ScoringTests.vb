@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 3 to 7 and 15: the scoring service through clsWaterSkiConnect and the main form, with the
+''' The scoring service through clsWaterSkiConnect and the main form, with the
 ''' scoring program played by a ScoringPeer on the stand-in.
 ''' </summary>
 <Collection("App")>

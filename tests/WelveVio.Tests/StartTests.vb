@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 1, 2 and 16: the start through My.Application, the event settings, and closing.
+''' The start through My.Application, the event settings, and closing.
 ''' </summary>
 <Collection("App")>
 Public Class StartTests
