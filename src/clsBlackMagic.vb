@@ -15,7 +15,7 @@ Public Class clsBlackMagic
 
     Private wsc As clsWaterSkiConnect
 
-    Public Event WaterSkiConnect_Log(message As String, priority As Integer)
+    Public Event BlackMagic_Log(message As String, priority As Integer)
 
     ''' <summary>
     ''' Fills the clip list newest first and selects the newest.
@@ -34,7 +34,7 @@ Public Class clsBlackMagic
         Dim clipNo As Integer = 0
         Dim highestClipNo As Integer = 0
 
-        Dim testList As New List(Of String)
+        Dim clipList As New List(Of String)
 
         Dim k As Integer
         For i = 0 To (bmdArray.Length - 1)
@@ -50,7 +50,7 @@ Public Class clsBlackMagic
                 ' without raising highestClipNo.
                 If clipNo > highestClipNo Then
                     If InStr(clipNoString, "GoLiveDelete") = 0 Then
-                        testList.Add(clipNoString)
+                        clipList.Add(clipNoString)
                         k += 1
                         highestClipNo = clipNo
                     End If
@@ -59,10 +59,10 @@ Public Class clsBlackMagic
         Next
 
         If k > 0 Then
-            ' k equals testList.Count. Walking backwards puts the highest number at index 0, e.g.
+            ' k equals clipList.Count. Walking backwards puts the highest number at index 0, e.g.
             ' clips 1,2,3 show as 3,2,1.
             For j = (k - 1) To 0 Step -1
-                frmIxteTec.lstClipList.Items.Add(testList(j))
+                frmIxteTec.lstClipList.Items.Add(clipList(j))
             Next
             frmIxteTec.lstClipList.SelectedIndex = 0
         End If
@@ -112,7 +112,7 @@ Public Class clsBlackMagic
                     myCompleteMessage = String.Concat(myCompleteMessage, returnData)
                 End While
 
-                RaiseEvent WaterSkiConnect_Log("BMD returned: " & myCompleteMessage, 3)
+                RaiseEvent BlackMagic_Log("BMD returned: " & myCompleteMessage, 3)
 
                 BMDReturnData = myCompleteMessage
 
@@ -121,7 +121,7 @@ Public Class clsBlackMagic
 
                 ' Closing here is what makes BMDConnectCheck see Connected = False and reconnect.
                 TcpClient.Close()
-                RaiseEvent WaterSkiConnect_Log("BMD returned: " & ex.Message, 3)
+                RaiseEvent BlackMagic_Log("BMD returned: " & ex.Message, 3)
 
             End Try
         End If
@@ -171,7 +171,7 @@ Public Class clsBlackMagic
                 End While
 
 
-                RaiseEvent WaterSkiConnect_Log("BMD returned: " & myCompleteMessage, 3)
+                RaiseEvent BlackMagic_Log("BMD returned: " & myCompleteMessage, 3)
 
                 frmIxteTec.lblBMDStatus.BackColor = Color.DarkGreen
                 frmIxteTec.btnBMDConnect.Visible = False
@@ -197,7 +197,7 @@ Public Class clsBlackMagic
 
         Catch exception As SocketException
 
-            RaiseEvent WaterSkiConnect_Log("BMD returned: " & exception.Message, 3)
+            RaiseEvent BlackMagic_Log("BMD returned: " & exception.Message, 3)
 
             frmIxteTec.lblBMDStatus.BackColor = Color.Red
             frmIxteTec.btnBMDConnect.Visible = True
@@ -429,11 +429,11 @@ Public Class clsBlackMagic
     Public Sub BMDGetDeviceInfo()
         Dim bmdArray() As String
         Dim bmdArrayValue As String
-        Dim bmdStatus As String
-        Dim bmdStatusMain, bmdStatusSub As String
+        Dim bmdVersion As String
+        Dim bmdVersionMajor, bmdVersionMinor As String
         Dim bmdCorrectVersion As Boolean
 
-        bmdStatus = "    "
+        bmdVersion = "    "
 
         BMDWriteCommand("device info")
 
@@ -445,28 +445,28 @@ Public Class clsBlackMagic
 
                 bmdArrayValue = bmdArray(i)
                 If InStr(bmdArrayValue, "software version:") > 0 Then
-                    bmdStatus = bmdArrayValue.Substring(InStr(bmdArrayValue, "software version: ") + 17)
+                    bmdVersion = bmdArrayValue.Substring(InStr(bmdArrayValue, "software version: ") + 17)
 
                 End If
             Next
 
             ' Major and minor are the first two dot-separated parts: "8.4.1" gives major 8 and minor 4.
-            bmdStatusMain = Split(bmdStatus, ".")(0)
-            bmdStatusSub = Split(bmdStatus & ".", ".")(1)
+            bmdVersionMajor = Split(bmdVersion, ".")(0)
+            bmdVersionMinor = Split(bmdVersion & ".", ".")(1)
 
             bmdCorrectVersion = False
             ' Any major above 8 passes. Major 8 needs minor 4 or more. The patch digit is not
             ' checked, and a reply without a version line reads as version 0.
-            If Val(bmdStatusMain) > 8 Then
+            If Val(bmdVersionMajor) > 8 Then
                 bmdCorrectVersion = True
-            ElseIf Val(bmdStatusMain) = 8 And Val(bmdStatusSub) >= 4 Then
+            ElseIf Val(bmdVersionMajor) = 8 And Val(bmdVersionMinor) >= 4 Then
                 bmdCorrectVersion = True
             End If
 
             If bmdCorrectVersion = False Then
                 frmIxteTec.lblBMDStatus.BackColor = Color.Red
                 frmIxteTec.lblBMDStatus.ForeColor = Color.White
-                frmIxteTec.lblBMDStatus.Text = "needs to be at version 8.4.1 or higher (" & bmdStatus & ")"
+                frmIxteTec.lblBMDStatus.Text = "needs to be at version 8.4.1 or higher (" & bmdVersion & ")"
 
                 frmIxteTec.WindowState = FormWindowState.Normal
             End If
@@ -547,33 +547,30 @@ Public Class clsBlackMagic
     ''' </summary>
     Public Sub BMDRecord()
 
-        Dim clipName, timeStamp, startListNo, trickPassNo, calledBy As String
-        Dim EyeTrickVideo As Boolean
+        Dim clipName, timeStamp, skierName, passName, eventType As String
         timeStamp = Date.Now.ToString("yyMMddHHmm")
-        EyeTrickVideo = frmIxteTec.rdoFunctionS.Checked
 
         If BMDGetTransportStatusIsRecording() Then
             endTime = endTime.AddSeconds(7)
-            ' Keeps focus off Record, as the inline note says.
             frmIxteTec.btnBMDStop.Focus() ' Focus the stop button so that a later press of the RECORD button will work properly
         Else
 
 
             If frmIxteTec.rdoFunctionS.Checked = True Then
-                startListNo = frmIxteTec.txtSlalomCurrentSkier.Text
+                skierName = frmIxteTec.txtSlalomCurrentSkier.Text
                 ' The pass part is "speed-rope" for slalom and the trick pass text otherwise.
-                trickPassNo = frmIxteTec.cmbSlalomSpeed.SelectedItem
-                trickPassNo = trickPassNo & "-" & frmIxteTec.cmbSlalomRope.SelectedItem
-                calledBy = "SLALOM"
+                passName = frmIxteTec.cmbSlalomSpeed.SelectedItem
+                passName = passName & "-" & frmIxteTec.cmbSlalomRope.SelectedItem
+                eventType = "SLALOM"
             Else
-                startListNo = frmIxteTec.cmbStartList.Text
-                trickPassNo = frmIxteTec.cmbTrickPass.Text
-                calledBy = "TRICK"
+                skierName = frmIxteTec.cmbStartList.Text
+                passName = frmIxteTec.cmbTrickPass.Text
+                eventType = "TRICK"
             End If
 
             If frmIxteTec.chkPhantom.Checked = False Then
-                ' Name is "HyperDeck_<yyMMddHHmm>-<SLALOM|TRICK>-<start list>-<pass>".
-                clipName = "HyperDeck_" & timeStamp & "-" & calledBy & "-" & startListNo & "-" & trickPassNo
+                ' Name is "HyperDeck_<yyMMddHHmm>-<SLALOM|TRICK>-<skier>-<pass>".
+                clipName = "HyperDeck_" & timeStamp & "-" & eventType & "-" & skierName & "-" & passName
                 BMDWriteCommand("record:name:" & clipName)
 
                 frmIxteTec.btnBMDGoLive.Enabled = False

@@ -39,7 +39,7 @@ Public Class frmIxteTec
         ' Add any initialization after the InitializeComponent() call.
         Me.Text = "WaterSkier Software Black Magic Shuttle HD Manager  v" & My.Settings.Version_Major & "." & My.Settings.Version_Minor & "." & My.Settings.Version_Revision & " " & My.Settings.Version_Comment
         bmd = New clsBlackMagic
-        AddHandler bmd.WaterSkiConnect_Log, AddressOf waterskiconnect_event_log
+        AddHandler bmd.BlackMagic_Log, AddressOf waterskiconnect_event_log
         wsc = New clsWaterSkiConnect(False, True, False)
         AddHandler wsc.WaterSkiConnect_Status, AddressOf waterskiconnect_status
         AddHandler wsc.WaterSkiConnect_Log, AddressOf waterskiconnect_event_log
