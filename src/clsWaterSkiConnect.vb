@@ -408,7 +408,6 @@ Public Class clsWaterSkiConnect
     ''' </summary>
     Public Shared Function ReplaceDoubleDoubleQuotes(ByVal Line As String) As String
         Dim outStr As String = Line
-        Dim strPattern As String = """"""
         Dim strOneQuote As String = """"
         Dim strUnescapedSlash As String = "\\\"""
         Dim strEscapedQuote As String = """\"""
@@ -416,7 +415,7 @@ Public Class clsWaterSkiConnect
 
 
         outStr = Replace(outStr, vbCrLf, "")
-        outStr = Replace(outStr, strUnescapedSlash, """")
+        outStr = Replace(outStr, strUnescapedSlash, strOneQuote)
         outStr = Replace(outStr, strEscapedQuote, "")
         outStr = Replace(outStr, strBadQuoteSlash, "")
 

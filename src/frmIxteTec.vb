@@ -446,9 +446,7 @@ Public Class frmIxteTec
             If cmbTrickPass.SelectedIndex = 0 Then
                 cmbTrickPass.SelectedIndex = 1
             Else
-                Dim count As Integer
-                count = cmbStartList.SelectedIndex
-                If count < cmbStartList.Items.Count - 1 Then
+                If cmbStartList.SelectedIndex < cmbStartList.Items.Count - 1 Then
                     cmbStartList.SelectedIndex += 1
                 End If
             End If
@@ -489,7 +487,6 @@ Public Class frmIxteTec
                 Me.cmbStartList.Items.Clear()
                 Dim myFile As System.IO.StreamReader = System.IO.File.OpenText(objDialog.FileName)
                 Dim currentline As String = Nothing
-                Dim currentITEM As Integer = 0
                 While myFile.Peek <> -1
                     currentline = myFile.ReadLine
                     cmbStartList.Items.Add(currentline)
@@ -510,7 +507,6 @@ Public Class frmIxteTec
                 Me.cmbStartList.Items.Clear()
                 Dim myFile As System.IO.StreamReader = System.IO.File.OpenText(strFileName)
                 Dim currentline As String = Nothing
-                Dim currentITEM As Integer = 0
                 While myFile.Peek <> -1
                     currentline = myFile.ReadLine
                     cmbStartList.Items.Add(currentline)
@@ -633,7 +629,6 @@ Public Class frmIxteTec
 
         Me.cmbTrickStartLists.Items.Clear()
         If txtEVENTID.Text <> "" Then
-            Dim mainDir As New System.IO.DirectoryInfo(FilePath & "\IxteTec\")
             ' Create a info object to scan files
             Dim di As New System.IO.DirectoryInfo(FilePath & "\IxteTec\")
             For Each fi In di.GetFiles(txtEVENTID.Text & txtEVENTSUBID.Text & "*.txt", System.IO.SearchOption.TopDirectoryOnly)
