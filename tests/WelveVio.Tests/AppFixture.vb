@@ -60,6 +60,15 @@ Public Class AppFixture
         Return False
     End Function
 
+    ''' <summary>Opens one more main window, with a scoring connection of its own.</summary>
+    Public Shared Function ShowNewWindow() As frmIxteTec
+        Return OnUi(Function()
+                        Dim window As New frmIxteTec
+                        window.Show()
+                        Return window
+                    End Function)
+    End Function
+
     Public Shared Function LogText() As String
         Return OnUi(Function() String.Join(vbLf, Form.lstLog.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
     End Function

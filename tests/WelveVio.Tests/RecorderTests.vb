@@ -19,6 +19,10 @@ Public Class RecorderTests
 
     Private Sub ConnectTo(Optional settings As Dictionary(Of String, String) = Nothing)
         recorder.Restart(settings)
+        PressConnect()
+    End Sub
+
+    Private Sub PressConnect()
         AppFixture.OnUi(Sub()
                             f.btnBMDConnect.Visible = True
                             f.btnBMDConnect.PerformClick()
@@ -43,10 +47,7 @@ Public Class RecorderTests
         Click(Function() f.btnBMDPlay100)
         Click(Function() f.btnBMDGoLive)
         RecordOneClip("First")
-        AppFixture.OnUi(Sub()
-                            f.btnBMDConnect.Visible = True
-                            f.btnBMDConnect.PerformClick()
-                        End Sub)
+        PressConnect()
 
         Assert.Equal("Connected", AppFixture.OnUi(Function() f.lblBMDStatus.Text))
         Assert.Equal(Color.DarkGreen, AppFixture.OnUi(Function() f.lblBMDStatus.BackColor))

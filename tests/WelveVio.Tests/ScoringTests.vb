@@ -30,11 +30,7 @@ Public Class ScoringTests
         Dim second As frmIxteTec = Nothing
         Try
             Dim seen As New List(Of String)
-            second = AppFixture.OnUi(Function()
-                                         Dim s As New frmIxteTec
-                                         s.Show()
-                                         Return s
-                                     End Function)
+            second = AppFixture.ShowNewWindow()
             Assert.True(AppFixture.WaitFor(Function() second.lblStatus.Text = "Connected", 20))
             AppFixture.OnUi(Sub()
                                 AddHandler second.lblStatus.TextChanged, Sub() seen.Add(second.lblStatus.Text)

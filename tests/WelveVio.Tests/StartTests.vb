@@ -49,11 +49,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub ClosingShutsTheServiceConnectionDown()
-        Dim second = AppFixture.OnUi(Function()
-                                         Dim f As New frmIxteTec
-                                         f.Show()
-                                         Return f
-                                     End Function)
+        Dim second = AppFixture.ShowNewWindow()
         Dim wscField = GetType(frmIxteTec).GetField("wsc", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim wsc As clsWaterSkiConnect = wscField.GetValue(second)
         Assert.True(AppFixture.WaitFor(Function() second.lblStatus.Text = "Connected", 20))
