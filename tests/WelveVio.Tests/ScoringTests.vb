@@ -120,7 +120,10 @@ Public Class ScoringTests
             Dim message = ClickToOpen(Function() f.btnTrickLoadStartList, "Load Start List")
             AppFixture.OnUi(Sub() message.Close())
 
-            ' Once the service is gone the button loads a file chosen in a file dialog.
+            ' Once the service is gone the button loads a file chosen in a file dialog. Mono's dialog
+            ' opens on the desktop folder when the folder it last showed is gone, and stops at a
+            ' message if the desktop folder is missing too.
+            IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
             Dim chosen = Path.Combine(Folder, "chosen.txt")
             IO.File.WriteAllLines(chosen, {"Fay", "Gus"})
             AppFixture.Service.Dispose()
