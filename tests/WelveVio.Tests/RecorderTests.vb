@@ -38,6 +38,8 @@ Public Class RecorderTests
                         End Sub)
         Click(Function() f.btnBMDRecord)
         Click(Function() f.btnBMDStop)
+        ' Go Live shows again once the transport poll sees that the recording has stopped.
+        Assert.True(AppFixture.WaitFor(Function() f.btnBMDGoLive.Visible))
     End Sub
 
     <Fact>
